@@ -491,7 +491,7 @@ Public Class mdiDataLink
         End Try
     End Function
 
-    Private Function fmdiChildShow() As Boolean
+    Friend Shared Function fmdiChildShow() As Boolean
         Dim i As Integer
 
         ' FF01 records open an mdiChild window and all others an mdiChildDiameter window; Tag

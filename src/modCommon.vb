@@ -327,6 +327,7 @@ Module modCommon
 	Public gMeasurementDataStartNo As integer									'計測データ開始No
 	Public gJpegSaveSetting As sJpegSaveSetting									'JPEG設定構造体変数
 	Public gJegSelectData() As Integer											'選択データ一時保存先
+	Public ec As New SerialComm													'シリアルポート
 
 	Structure sMeasurementInformation										'測定情報構造体
 		Dim Ver As string														'Ver
