@@ -63,7 +63,7 @@ Partial Class mdiDataLink
         Me.lbCOM.Font = New System.Drawing.Font("MS UI Gothic", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.lbCOM.Location = New System.Drawing.Point(111, 22)
         Me.lbCOM.Name = "lbCOM"
-        Me.lbCOM.Size = New System.Drawing.Size(60, 14)
+        Me.lbCOM.Size = New System.Drawing.Size(60, 18)
         Me.lbCOM.TabIndex = 3
         Me.lbCOM.Text = "COM999"
         Me.lbCOM.TextAlign = System.Drawing.ContentAlignment.MiddleCenter

@@ -188,7 +188,9 @@ Public Class mdiDataLink
 
             MsgBox("データ転送処理が正常終了しました。" & vbCrLf & "各測定データを確認して下さい。", MsgBoxStyle.Information)
 
-            Me.Close()
+            ' The form is disabled while this runs, and Mono ignores Close on a disabled form; the
+            ' dialog result ends the dialog all the same.
+            Me.DialogResult = DialogResult.Cancel
 
         Catch ex As Exception
             MsgBox("エラーが発生しました。" & vbCrLf & "データ転送処理を中止します。" & vbCrLf & _
