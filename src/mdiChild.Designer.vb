@@ -248,6 +248,7 @@ Partial Class mdiChild
         '
         'dgvMark
         '
+        Me.dgvMark.AllowUserToAddRows = False
         Me.dgvMark.AllowUserToDeleteRows = False
         Me.dgvMark.AllowUserToResizeColumns = False
         Me.dgvMark.AllowUserToResizeRows = False

@@ -313,13 +313,9 @@ Public Class mdiChild
                     .Data(ii).CoordinatesY = jGraphY + iGraphRate * .Data(ii).DataValue
 
                     'dgvMarkに出力
-                    If ii <> .DataCnt - 1 Then
-                        ' Rows.Clear leaves the grid's new-row entry in place, because
-                        ' AllowUserToAddRows keeps its default. So one row fewer than DataCnt is
-                        ' added, and the last reading fills that entry. Grid row index then equals
-                        ' reading index, which dgvMark_Click relies on.
-                        dgvMark.Rows.Add()
-                    End If
+                    ' One row per reading (the grid has no new-row entry, whose cells Mono leaves
+                    ' empty). Grid row index then equals reading index, which dgvMark_Click relies on.
+                    dgvMark.Rows.Add()
                     ' Cell indexes follow the AddRange order in the designer (No., かぶり, 鉄筋径, モード),
                     ' not the ColumnN names. Index 1 is Column3 and index 2 is Column2.
                     dgvMark.Item(0, ii).Value = CStr(ii + 1)
@@ -843,7 +839,7 @@ Public Class mdiChild
                 ' Rounds half away from zero. A total of 85 over 2 gives 42.5, which becomes 43
                 ' (banker's rounding would give 42). A total of 127 over 3 gives 42.33, which
                 ' becomes 42.
-                .AverageValue = CInt(Math.Round(AverageValue / .DataCnt, MidpointRounding.AwayFromZero))
+                .AverageValue = CInt(Math.Round(AverageValue / .DataActiveCnt, MidpointRounding.AwayFromZero))
                 .MaxValue_MinValue = .MaxValue - .MinValue
                 '標準偏差の計算
                 dblData = 0
@@ -855,7 +851,7 @@ Public Class mdiChild
                 ' Rounds to one decimal by scaling by 10. For example, a root of 3.14159 becomes
                 ' 31.4159, rounds to 31, and ends as 3.1. The squared differences use the
                 ' already-rounded integer mean.
-                .StandardDeviation = Math.Round(Math.Sqrt(dblData / .DataCnt) * 10, MidpointRounding.AwayFromZero) / 10
+                .StandardDeviation = Math.Round(Math.Sqrt(dblData / .DataActiveCnt) * 10, MidpointRounding.AwayFromZero) / 10
             End With
         Catch ex As Exception
             Err.Clear()                                                 'エラー処理
@@ -913,7 +909,7 @@ Public Class mdiChild
                 ' The same max, min, mean and deviation code appears in DeleateData and
                 ' dgvMark_Click. Keep all three identical, or the figures will differ depending on
                 ' which action changed the data.
-                .AverageValue = CInt(Math.Round(AverageValue / .DataCnt, MidpointRounding.AwayFromZero))
+                .AverageValue = CInt(Math.Round(AverageValue / .DataActiveCnt, MidpointRounding.AwayFromZero))
                 .MaxValue_MinValue = .MaxValue - .MinValue
                 '標準偏差の計算
                 dblData = 0
@@ -923,7 +919,7 @@ Public Class mdiChild
                         dblData = dblData + (.Data(ii).DataValue - .AverageValue) ^ 2
                     End If
                 Next ii
-                .StandardDeviation = Math.Round(Math.Sqrt(dblData / .DataCnt) * 10, MidpointRounding.AwayFromZero) / 10
+                .StandardDeviation = Math.Round(Math.Sqrt(dblData / .DataActiveCnt) * 10, MidpointRounding.AwayFromZero) / 10
             End With
         Catch ex As Exception
             Err.Clear()                                                 'エラー処理
@@ -1334,7 +1330,7 @@ Public Class mdiChild
                 '代入(除算は小数点第1位で四捨五入)
                 .MaxValue = MaxValue
                 .MinValue = MinValue
-                .AverageValue = CInt(Math.Round(AverageValue / .DataCnt, MidpointRounding.AwayFromZero))
+                .AverageValue = CInt(Math.Round(AverageValue / .DataActiveCnt, MidpointRounding.AwayFromZero))
                 .MaxValue_MinValue = .MaxValue - .MinValue
                 '標準偏差の計算
                 dblData = 0
@@ -1344,7 +1340,7 @@ Public Class mdiChild
                         dblData = dblData + (.Data(ii).DataValue - .AverageValue) ^ 2
                     End If
                 Next ii
-                .StandardDeviation = Math.Round(Math.Sqrt(dblData / .DataCnt) * 10, MidpointRounding.AwayFromZero) / 10
+                .StandardDeviation = Math.Round(Math.Sqrt(dblData / .DataActiveCnt) * 10, MidpointRounding.AwayFromZero) / 10
             End With
             'データ上書き後、再描画
             bRet = DrawPicture()

@@ -30,7 +30,7 @@ Public Module TestHelper
     ''' 1000 times its number, the cover value, mode 1, diameter code 3 (D13)) or 12 bytes (the code).
     ''' </summary>
     Public Function ScannerRecord(ByVal kind As Byte, ByVal no As Byte, ByVal ParamArray values() As Integer) As Byte()
-        Dim r As New List(Of Byte) From {&HFF, kind, 1, 0, 0, 0, no, &H26, &H12, &H1, &H10, &H20, &H30, 0, 0, CByte(values.Length)}
+        Dim r As New List(Of Byte) From {&HFF, kind, 1, 0, 0, 0, no, &H26, &H12, &H1, &H10, &H20, &H30, 0, 0, CByte((values.Length \ 10) * 16 + values.Length Mod 10)}
         For i = 0 To values.Length - 1
             If kind = 1 Then
                 Dim ad = 1000 * (i + 1)
