@@ -11,8 +11,9 @@ Public Class mdiMain
     Public mdiChildDiameterInstance As mdiChildDiameter
 
     ''' <summary>
-    ''' TDL header lengths in bytes, then the bytes of one reading. Cover records (FF01) keep seven
-    ''' bytes of figures and eleven a reading; diameter records (FF02) one byte a reading.
+    ''' TDL header lengths in bytes, then the bytes of one reading. DataCnt lies at byte 74 of a
+    ''' cover record (FF01), which has eleven bytes a reading, and at byte 73 of a diameter record
+    ''' (FF02), which has one.
     ''' </summary>
     Private Const TDL_COVER_HEADER = 85
     Private Const TDL_COVER_READING = 11
@@ -339,7 +340,7 @@ Public Class mdiMain
 
         With pData
             If Bytes(1) = &H1 Then
-                If Bytes.Length < TDL_COVER_HEADER OrElse Bytes.Length <> TDL_COVER_HEADER + TDL_COVER_READING * fBytesNumber(Bytes, 82, 3) Then
+                If Bytes.Length < TDL_COVER_HEADER OrElse Bytes.Length <> TDL_COVER_HEADER + TDL_COVER_READING * fBytesNumber(Bytes, 74, 3) Then
                     Return False
                 End If
                 Dim f As sTDLFiles
