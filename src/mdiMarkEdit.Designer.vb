@@ -153,7 +153,7 @@ Partial Class mdiMarkEdit
         Me.cbMode.ForeColor = System.Drawing.Color.Red
         Me.cbMode.Location = New System.Drawing.Point(97, 72)
         Me.cbMode.Name = "cbMode"
-        Me.cbMode.Size = New System.Drawing.Size(52, 18)
+        Me.cbMode.Size = New System.Drawing.Size(52, 24)
         Me.cbMode.TabIndex = 12
         Me.cbMode.Text = "浅"
         Me.cbMode.TextAlign = System.Drawing.ContentAlignment.MiddleCenter

@@ -93,16 +93,17 @@ Public Class mdiMarkEdit
     End Sub
 
     Private Sub btキャンセル_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btキャンセル.Click
-        ' Hiding without setting pDiameter leaves the caller with the old diameter.
-        Me.Hide()
+        ' Ending the dialog without setting pDiameter leaves the caller with the old diameter.
+        Me.DialogResult = DialogResult.Cancel
     End Sub
 
     Private Sub btOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btOK.Click
         With Me
             .pDiameter = DiameterSelectedIndexs(.cbDiameter.SelectedIndex)    '径の設定
         End With
-        ' The form is hidden rather than closed so the caller can still read pDiameter.
-        Me.Hide()
+        ' The dialog result hides the form rather than closing it, so the caller can still read
+        ' pDiameter; after a plain Hide, Mono leaves the other windows disabled.
+        Me.DialogResult = DialogResult.OK
     End Sub
 
     ''' <summary>
