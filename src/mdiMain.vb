@@ -131,25 +131,23 @@ Public Class mdiMain
     ''' and writes record n there. Cancel and a write error give False.
     ''' </summary>
     Public Function TDLfileSave(ByVal n As Integer) As Boolean
-        Dim dlg As New SaveFileDialog
-        dlg.Filter = "TDLファイル (*.tdl)|*.tdl"
-        dlg.FileName = fDefaultFileName(n) & ".tdl"
-        If dlg.ShowDialog(Me) <> DialogResult.OK Then
+        Dim FileName As String = fAskSaveFile(n, "TDLファイル (*.tdl)|*.tdl", ".tdl")
+        If FileName = "" Then
             Return False
         End If
-        Return fTDLSaveAs(n, dlg.FileName)
+        Return fTDLSaveAs(n, FileName)
     End Function
 
     ''' <summary>
     ''' Asks once for a folder and writes the record of every open child window there.
     ''' </summary>
     Public Function AllTDLSave() As Boolean
-        Dim dlg As New FolderBrowserDialog
-        If dlg.ShowDialog(Me) <> DialogResult.OK Then
+        Dim Folder As String = fAskFolder()
+        If Folder = "" Then
             Return False
         End If
         For Each frm As Object In Me.MdiChildren
-            If fTDLSaveAs(frm.pMeasurementDataCnt, IO.Path.Combine(dlg.SelectedPath, fDefaultFileName(frm.pMeasurementDataCnt) & ".tdl")) = False Then
+            If fTDLSaveAs(frm.pMeasurementDataCnt, IO.Path.Combine(Folder, fDefaultFileName(frm.pMeasurementDataCnt) & ".tdl")) = False Then
                 Return False
             End If
             frm.Text = gReceptionData(frm.pMeasurementDataCnt).TDLFileName
@@ -161,19 +159,11 @@ Public Class mdiMain
     ''' Saves the chart of record n's window as JPEG, and its readings as CSV when the setting says so.
     ''' </summary>
     Public Function JpegSave(ByVal n As Integer) As Boolean
-        Dim dlg As New SaveFileDialog
-        dlg.Filter = "JPEGファイル (*.jpg)|*.jpg"
-        dlg.FileName = fDefaultFileName(n) & ".jpg"
-        If dlg.ShowDialog(Me) <> DialogResult.OK Then
+        Dim FileName As String = fAskSaveFile(n, "JPEGファイル (*.jpg)|*.jpg", ".jpg")
+        If FileName = "" Then
             Return False
         End If
-        Try
-            fJpegWrite(n, dlg.FileName)
-        Catch ex As Exception
-            MsgBox("JPEG保存に失敗しました。" & vbCrLf & ex.Message, MsgBoxStyle.Critical)
-            Return False
-        End Try
-        Return True
+        Return fJpegSaveAs(n, FileName)
     End Function
 
     ''' <summary>
@@ -181,19 +171,16 @@ Public Class mdiMain
     ''' whose last slot is unused.
     ''' </summary>
     Public Function AllJpegSave() As Boolean
-        Dim dlg As New FolderBrowserDialog
+        Dim Folder As String = fAskFolder()
         Dim i As Integer
-        If dlg.ShowDialog(Me) <> DialogResult.OK Then
+        If Folder = "" Then
             Return False
         End If
-        Try
-            For i = 0 To UBound(gJegSelectData) - 1
-                fJpegWrite(gJegSelectData(i), IO.Path.Combine(dlg.SelectedPath, fDefaultFileName(gJegSelectData(i)) & ".jpg"))
-            Next
-        Catch ex As Exception
-            MsgBox("JPEG保存に失敗しました。" & vbCrLf & ex.Message, MsgBoxStyle.Critical)
-            Return False
-        End Try
+        For i = 0 To UBound(gJegSelectData) - 1
+            If fJpegSaveAs(gJegSelectData(i), IO.Path.Combine(Folder, fDefaultFileName(gJegSelectData(i)) & ".jpg")) = False Then
+                Return False
+            End If
+        Next
         Return True
     End Function
 
@@ -217,6 +204,37 @@ Public Class mdiMain
             End If
             Return IIf(.DataDiscernment = "FF01", "K", "D") & Format(CDate(.MeasurementDate), "yyyyMMdd") & Format(CDate(.MeasurementTime), "HHmmss") & "_" & .DataNo & "_" & .MeasurementPlace
         End With
+    End Function
+
+    ''' <summary>
+    ''' A SaveFileDialog proposing record n's default name; "" when cancelled.
+    ''' </summary>
+    Private Function fAskSaveFile(ByVal n As Integer, ByVal pFilter As String, ByVal pExtension As String) As String
+        Dim dlg As New SaveFileDialog
+        dlg.Filter = pFilter
+        dlg.FileName = fDefaultFileName(n) & pExtension
+        If dlg.ShowDialog(Me) <> DialogResult.OK Then
+            Return ""
+        End If
+        Return dlg.FileName
+    End Function
+
+    Private Function fAskFolder() As String
+        Dim dlg As New FolderBrowserDialog
+        If dlg.ShowDialog(Me) <> DialogResult.OK Then
+            Return ""
+        End If
+        Return dlg.SelectedPath
+    End Function
+
+    Private Function fJpegSaveAs(ByVal n As Integer, ByVal pFileName As String) As Boolean
+        Try
+            fJpegWrite(n, pFileName)
+        Catch ex As Exception
+            MsgBox("JPEG保存に失敗しました。" & vbCrLf & ex.Message, MsgBoxStyle.Critical)
+            Return False
+        End Try
+        Return True
     End Function
 
     Private Function fTDLSaveAs(ByVal n As Integer, ByVal pFileName As String) As Boolean
