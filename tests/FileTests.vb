@@ -56,6 +56,22 @@ Public Class FileTests
     End Sub
 
     <Fact>
+    Public Sub ASecondStartOpensItsFileAndBringsTheProgramForward()
+        Dim n = Receive(Transfer(ScannerRecord(2, 6, 3)))
+        Dim path = IO.Path.Combine(Dir, "second.tdl")
+        Try
+            ShownMain().fTDLFileWrite(n, path)
+            Dim e As New ApplicationServices.StartupNextInstanceEventArgs(New ObjectModel.ReadOnlyCollection(Of String)({path}), True)
+            CallPrivate(鉄測データリンカ.My.MyProject.Application, "MyApplication_StartupNextInstance", Nothing, e)
+            Assert.Equal("second.tdl", ShownMain().mdiChildDiameterInstance.Text)
+            Assert.True(e.BringToForeground)
+        Finally
+            CloseAll()
+            IO.Directory.Delete(Dir, True)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub FilesThatAreNotTdlAreRefused()
         Dim n = Receive(Transfer(ScannerRecord(1, 1, 30, 50)))
         Dim data As sReceptionData

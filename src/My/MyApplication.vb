@@ -35,14 +35,14 @@ Namespace My
                         'データファイルの場合
                         Result = My.Forms.mdiMain.OpenOneTDLFile(foundFile)
                         ' The first file that fails to load ends the loop, so any later files are
-                        ' not opened and the foreground setting below is not applied.
+                        ' not opened.
                         If Result = False Then Return
                 End Select
 
             Next
 
-            ' The running window is not activated when all loads succeed.
-            e.BringToForeground = False
+            ' The running window is brought to the front to show the files it opened.
+            e.BringToForeground = True
 
         End Sub
     End Class
