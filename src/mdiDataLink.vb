@@ -83,13 +83,14 @@ Public Class mdiDataLink
 
         Dim Pos As Integer
         Pos = InStr(strUseComNo, Str検索文字列)  ' 有効なポートり検索
-        If Pos = 0 Then Exit Sub
-
-        RtnString = clsString.Mid(strUseComNo, Pos + 40)
-        Pos = InStr(RtnString, ")")
-        RtnString = clsString.Mid(RtnString, 1, Pos - 1)
-        lbCOM.Text = RtnString
-        gCOMPortSetting.COMPort = clsString.Mid(RtnString, 4)
+        ' With no matching device, the port read from the settings, which the label shows, is used.
+        If Pos <> 0 Then
+            RtnString = clsString.Mid(strUseComNo, Pos + 40)
+            Pos = InStr(RtnString, ")")
+            RtnString = clsString.Mid(RtnString, 1, Pos - 1)
+            lbCOM.Text = RtnString
+            gCOMPortSetting.COMPort = clsString.Mid(RtnString, 4)
+        End If
 
         ' The receive loop calls DoEvents, so the form is disabled to keep Start from being
         ' clicked again mid-transfer.
@@ -159,7 +160,7 @@ Public Class mdiDataLink
                     ' IsNumeric lets decimals through and CInt rounds them, so "180.4" is accepted
                     ' as 180. The range 0 to 180 is inclusive; anything outside it falls back to
                     ' the default.
-                    If 0 <= CInt(AllowancePuttingOnThickness) And CInt(AllowancePuttingOnThickness) <= 180 Then
+                    If 0 <= Math.Round(CDbl(AllowancePuttingOnThickness)) And Math.Round(CDbl(AllowancePuttingOnThickness)) <= 180 Then
                         fSettingAllowancePuttingOnThickness = CInt(AllowancePuttingOnThickness)
                     Else
                         fSettingAllowancePuttingOnThickness = gMeasurementInformation.SettingAllowancePuttingOnThickness
@@ -251,14 +252,12 @@ Public Class mdiDataLink
                 InBuffer = ec.InBuffer
 
                 If InBuffer = 0 Then
-                    ' Only idle passes before the first byte count toward the timeout. Once data
-                    ' has arrived, T stays at 1 and the loop ends only when the last two bytes
-                    ' received are FF FF.
-                    If fReceptionCnt <> 0 Then
+                    ' Every idle pass counts toward the timeout, also after data has arrived; the
+                    ' loop ends early when the last two bytes received are FF FF.
+                    If fReceptionCnt > 1 Then
                         If fReceptionData(fReceptionCnt - 1) = &HFF And fReceptionData(fReceptionCnt - 2) = &HFF Then Exit Do
-                    Else
-                        T = T + 1
                     End If
+                    T = T + 1
                 End If
 
                 If InBuffer Then
@@ -396,12 +395,12 @@ Public Class mdiDataLink
                 End With
 
                 ' FF FF ends the transfer; FF 01 means another cover record follows, parsed from
-                ' the updated j.
+                ' the updated j. Each pass looks one byte further, as j moves on.
                 For i = 0 To fReceptionCnt - j
-                    If fReceptionData(j + i + 1) = &HFF And fReceptionData(j + i + 2) = &HFF Then
+                    If fReceptionData(j + 1) = &HFF And fReceptionData(j + 2) = &HFF Then
                         NxtCmd = True
                         Exit For
-                    ElseIf fReceptionData(j + i + 1) = &HFF And fReceptionData(j + i + 2) = &H1 Then
+                    ElseIf fReceptionData(j + 1) = &HFF And fReceptionData(j + 2) = &H1 Then
                         NxtCmd = False
                         j = j + 1
                         Exit For
@@ -414,6 +413,9 @@ Public Class mdiDataLink
 
         Catch ex As Exception
             fMakeKaburiDataProc = False
+            ' The records of this transfer are dropped, so a later transfer starts where this one did.
+            gMeasurementDataCnt = gMeasurementDataStartNo - 1
+            ReDim Preserve gReceptionData(gMeasurementDataCnt)
             MsgBox("エラーが発生しました。" & vbCrLf & "データ転送処理を中止します。", MsgBoxStyle.Critical)
             Err.Clear()
             Exit Function
@@ -471,10 +473,10 @@ Public Class mdiDataLink
 
                 ' Same scan as for cover data, but a following record must start with FF 02.
                 For i = 0 To fReceptionCnt - j
-                    If fReceptionData(j + i + 1) = &HFF And fReceptionData(j + i + 2) = &HFF Then
+                    If fReceptionData(j + 1) = &HFF And fReceptionData(j + 2) = &HFF Then
                         NxtCmd = True
                         Exit For
-                    ElseIf fReceptionData(j + i + 1) = &HFF And fReceptionData(j + i + 2) = &H2 Then
+                    ElseIf fReceptionData(j + 1) = &HFF And fReceptionData(j + 2) = &H2 Then
                         NxtCmd = False
                         j = j + 1
                         Exit For
@@ -487,6 +489,9 @@ Public Class mdiDataLink
 
         Catch ex As Exception
             fMakeSuiteiDataProc = False
+            ' The records of this transfer are dropped, so a later transfer starts where this one did.
+            gMeasurementDataCnt = gMeasurementDataStartNo - 1
+            ReDim Preserve gReceptionData(gMeasurementDataCnt)
             MsgBox("エラーが発生しました。" & vbCrLf & "データ転送処理を中止します。", MsgBoxStyle.Critical)
             Err.Clear()
             Exit Function
