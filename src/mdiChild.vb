@@ -97,8 +97,7 @@ Public Class mdiChild
         'アンロード確認
         If gReceptionData(Me.pMeasurementDataCnt).SaveFlg = False Then
             ' Yes saves and then closes, No closes without saving, and Cancel keeps the window
-            ' open. The save result only decides whether the success message appears; the close
-            ' goes ahead either way.
+            ' open. A save that is cancelled or fails keeps the window open too.
             intRet = MsgBox("閉じようとしている測定データはまだファイル保存されていません。" + vbCrLf + _
                                 "保存してから閉じますか？", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton3)
             If intRet = vbCancel Then
@@ -108,6 +107,8 @@ Public Class mdiChild
                 If bRet = True Then
                     MsgBox("ファイル保存が正常終了しました。" + vbCrLf + _
                                 "TDLファイルを確認して下さい。", MsgBoxStyle.Information)
+                Else
+                    e.Cancel = True
                 End If
             End If
         End If
@@ -156,6 +157,7 @@ Public Class mdiChild
             With gReceptionData(Me.pMeasurementDataCnt)
                 ' The grid and the image are rebuilt from scratch on every call, and all stored
                 ' dot coordinates are overwritten.
+                If pbJpeg.Image IsNot Nothing Then pbJpeg.Image.Dispose()
                 pbJpeg.Image = Nothing
                 dgvMark.Rows.Clear()
                 'グラフサイズの調整
@@ -403,7 +405,7 @@ Public Class mdiChild
         If IsNumeric(strInputData) = True Then
             ' CInt rounds a fractional entry to the nearest even number, so "12.5" becomes 12. The
             ' range check uses the rounded value, so "999.4" passes as 999.
-            If 0 <= CInt(strInputData) And CInt(strInputData) <= 999 Then
+            If 0 <= Math.Round(CDbl(strInputData)) And Math.Round(CDbl(strInputData)) <= 999 Then
                 ' Stored as three digits; for example, 7 becomes "007".
                 gReceptionData(Me.pMeasurementDataCnt).DataNo = Format(CInt(strInputData), "000")
             Else
@@ -561,7 +563,7 @@ Public Class mdiChild
         End If
         If IsNumeric(strInputData) = True Then
             ' The 0 to 180 range matches the largest value the rate-1 chart can show.
-            If 0 <= CInt(strInputData) And CInt(strInputData) <= 180 Then
+            If 0 <= Math.Round(CDbl(strInputData)) And Math.Round(CDbl(strInputData)) <= 180 Then
                 gReceptionData(Me.pMeasurementDataCnt).SettingAllowancePuttingOnThickness = CInt(strInputData)
             Else
                 MsgBox("許容かぶり厚は0～180の間で入力してください。", MsgBoxStyle.Exclamation, "数字入力不正")
@@ -634,10 +636,9 @@ Public Class mdiChild
         If bRet = True Then
             MsgBox("ファイル保存が正常終了しました。" + vbCrLf + _
                         "TDLファイルを確認して下さい。", MsgBoxStyle.Information)
+            ' Only a successful save titles the window with the file name.
+            Me.Text = gReceptionData(Me.pMeasurementDataCnt).TDLFileName
         End If
-        ' Runs whether or not the save succeeded, so the title shows whatever TDLFileName holds
-        ' afterwards.
-        Me.Text = gReceptionData(Me.pMeasurementDataCnt).TDLFileName
     End Sub
     Private Sub tmFileMenuすべてを保存_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmFileMenuすべてを保存.Click
         Dim bRet As Boolean
@@ -1225,8 +1226,9 @@ Public Class mdiChild
             e.Graphics.DrawImage(img, e.MarginBounds)
 
             ' HasMorePages decides whether PrintPage is called again. iPage advances on every
-            ' call, so it must be reset before each Print; tmFileMenu印刷_Click does that.
-            If iPage = iEndPage Then
+            ' call, so it must be reset before each Print; tmFileMenu印刷_Click does that. An end
+            ' page of 0 (no readings) stops after the first page.
+            If iPage >= iEndPage Then
                 '印刷するページが無い場合
                 e.HasMorePages = False
             Else
@@ -1291,7 +1293,7 @@ Public Class mdiChild
                 '---- モードもしくは測定径の再編集が入らない場合
                 If Mode = objEdit.pMode And Diameter = objEdit.pDiameter Then
                     ' If neither mode nor diameter changed, nothing is recomputed or redrawn.
-                    objEdit.Close()
+                    objEdit.Dispose()
                     Exit Sub
                 End If
                 '再編集されたモードと測定径でデータを上書きする
@@ -1301,7 +1303,7 @@ Public Class mdiChild
                 ' mode and diameter. CInt rounds half to even, so 42.5 becomes 42.
                 .DataValue = CInt(DepthCal(.Mode, fsExpectationReinforcedConcreteDiameter(.Diameter), .ADData1, .ADData2, .ExtensionMode))
             End With
-            objEdit.Close()
+            objEdit.Dispose()
 
             '全履歴データを読み込み、最大値、最小値、平均値を求める------------------------------------
             Dim MaxValue As Integer             '最大値
@@ -1348,6 +1350,7 @@ Public Class mdiChild
                 ' A failed redraw closes the window, the same as after the other edits.
                 Me.Close()
             End If
+            gReceptionData(Me.pMeasurementDataCnt).SaveFlg = False
         Catch ex As Exception
             Err.Clear()                                                 'エラー処理
         End Try

@@ -118,7 +118,7 @@ Public Class mdiChildDiameter
          Handles Me.FormClosing
 
         ' The default button is the third one, Cancel. Answering No closes without saving. A save
-        ' that returns False does not stop the close either.
+        ' that returns False keeps the window open.
         If gReceptionData(fMeasurementDataCnt).SaveFlg = False Then
             Dim Head As MsgBoxResult
             Dim Result As Boolean
@@ -139,6 +139,8 @@ Public Class mdiChildDiameter
                     MsgBox("ファイル保存が正常終了しました。" & vbCrLf & _
                            "TDLファイルを確認して下さい。", _
                            vbInformation, Nothing)
+                Else
+                    e.Cancel = True
                 End If
             End If
         End If
@@ -180,6 +182,7 @@ Public Class mdiChildDiameter
             Dr_Y = 83
 
             With gReceptionData(fMeasurementDataCnt)
+                If pbJpeg.Image IsNot Nothing Then pbJpeg.Image.Dispose()
                 pbJpeg.Image = Nothing
                 ' The table needs 120 px for the label column, 50 px per reading and a 10 px
                 ' margin. At the default width of 480, up to 7 readings fit (120 + 350 + 10 =
@@ -285,7 +288,7 @@ Public Class mdiChildDiameter
 
         If IsNumeric(LinkValue) Then
             ' IsNumeric accepts decimals, and CInt rounds them, so 1.5 is stored as 002.
-            If 0 <= CInt(LinkValue) And CInt(LinkValue) <= 999 Then
+            If 0 <= Math.Round(CDbl(LinkValue)) And Math.Round(CDbl(LinkValue)) <= 999 Then
                 ' Zero-padded to three digits, so 7 is stored as 007.
                 ResultValue = Format(CInt(LinkValue), "000")
                 gReceptionData(fMeasurementDataCnt).DataNo = ResultValue
@@ -562,10 +565,9 @@ Public Class mdiChildDiameter
             MsgBox("ファイル保存が正常終了しました。" & vbCrLf & _
                    "TDLファイルを確認して下さい。", _
                    vbInformation, Nothing)
+            ' Only a successful save titles the window with the file name.
+            Me.Text = gReceptionData(fMeasurementDataCnt).TDLFileName
         End If
-
-        ' The title is taken from TDLFileName even when the save returns False.
-        Me.Text = gReceptionData(fMeasurementDataCnt).TDLFileName
 
     End Sub
 
@@ -785,9 +787,9 @@ Public Class mdiChildDiameter
                 For iCnt = 0 To iDataCnt - 1
                     ' Each row holds six readings. Exit For leaves iCnt at 6, and the block after
                     ' the loop tests that value to decide whether to draw the second row. A page
-                    ' of exactly six readings ends the loop with iCnt = 6, but 6 < iDataCnt - 1 is
+                    ' of exactly six readings ends the loop with iCnt = 6, but 6 < iDataCnt is
                     ' then false, so no empty second row is drawn.
-                    If iCnt = 6 And iCnt < iDataCnt - 1 Then Exit For
+                    If iCnt = 6 And iCnt < iDataCnt Then Exit For
 
                     g.FillRectangle(Brushes.LightGray, Dr_X + 50 * iCnt, Dr_Y - 4, 50, 25)
 
@@ -811,7 +813,7 @@ Public Class mdiChildDiameter
 
                 ' True only when the first loop stopped at the row break, so iCnt must not be
                 ' changed between the loop and this test.
-                If iCnt = 6 And iCnt < iDataCnt - 1 Then
+                If iCnt = 6 And iCnt < iDataCnt Then
                     '数値
                     g.FillRectangle(Brushes.LightGray, 10, Dr_Y - 4, 110, 50)
 
@@ -827,7 +829,7 @@ Public Class mdiChildDiameter
 
                     '各計測データ
                     For iCnt = 6 To iDataCnt - 1
-                        If iCnt = 12 And iCnt < iDataCnt - 1 Then Exit For
+                        If iCnt = 12 And iCnt < iDataCnt Then Exit For
 
                         ' Subtracting 6 restarts the column at x = 120 for the second row. The 12
                         ' and 18 offsets below do the same for rows three and four.
@@ -849,7 +851,7 @@ Public Class mdiChildDiameter
                 Dr_X = 120
                 Dr_Y = 250
 
-                If iCnt = 12 And iCnt < iDataCnt - 1 Then
+                If iCnt = 12 And iCnt < iDataCnt Then
                     '数値
                     g.FillRectangle(Brushes.LightGray, 10, Dr_Y - 4, 110, 50)
 
@@ -865,7 +867,7 @@ Public Class mdiChildDiameter
 
                     '各計測データ
                     For iCnt = 12 To iDataCnt - 1
-                        If iCnt = 18 And iCnt < iDataCnt - 1 Then Exit For
+                        If iCnt = 18 And iCnt < iDataCnt Then Exit For
 
                         g.FillRectangle(Brushes.LightGray, Dr_X + 50 * (iCnt - 12), Dr_Y - 4, 50, 25)
 
@@ -885,7 +887,7 @@ Public Class mdiChildDiameter
                 Dr_X = 120
                 Dr_Y = 330
 
-                If iCnt = 18 And iCnt < iDataCnt - 1 Then
+                If iCnt = 18 And iCnt < iDataCnt Then
                     '数値
                     g.FillRectangle(Brushes.LightGray, 10, Dr_Y - 4, 110, 50)
 
@@ -922,8 +924,8 @@ Public Class mdiChildDiameter
                 e.Graphics.DrawImage(Image, e.MarginBounds)
 
                 ' Compared before iPage is incremented, so the page just drawn is the last one the
-                ' dialog asked for.
-                If iPage = iEndPage Then
+                ' dialog asked for; an end page of 0 (no readings) stops after the first page.
+                If iPage >= iEndPage Then
                     e.HasMorePages = False
                 Else
                     e.HasMorePages = True

@@ -35,6 +35,7 @@ Module modPaint
         GoldPen.Dispose()
         GreenPen.Dispose()
         
+		MSUIGothic6RFnt.Dispose()
 		MSUIGothic8RFnt.Dispose()
         MSUIGothic9BFnt.Dispose()
         MSUIGothic9RFnt.Dispose()

@@ -54,6 +54,39 @@ Public Class CoverWindowTests
     End Sub
 
     <Fact>
+    Public Sub ChangingADiameterInTheGridRecomputesOverActiveReadingsAndMarksTheSetUnsaved()
+        Dim n = Receive(Transfer(ScannerRecord(1, 1, 30, 50, 40, 20)))
+        Dim child As mdiChild = ShowRecords(n)
+        ' mdiMarkEdit, shown modally by the grid click, is answered as a user would: D51, then OK.
+        Dim answer As New Timer With {.Interval = 100}
+        AddHandler answer.Tick, Sub()
+                                    Dim edit = Application.OpenForms.OfType(Of mdiMarkEdit)().FirstOrDefault()
+                                    If edit Is Nothing Then Return
+                                    answer.Stop()
+                                    edit.cbDiameter.SelectedIndex = 12
+                                    edit.btOK.PerformClick()
+                                End Sub
+        Try
+            CallPrivate(child, "DataActiveProc", 1)
+            gReceptionData(n).SaveFlg = True
+            child.dgvMark.CurrentCell = child.dgvMark.Item(0, 0)
+            answer.Start()
+            CallPrivate(child, "dgvMark_Click", Nothing, EventArgs.Empty)
+            Dim depth = CInt(DepthCal(1, "D51", 1000, 1000, 0))
+            With gReceptionData(n)
+                Assert.Equal(13, .Data(0).Diameter)
+                Assert.Equal(depth, .Data(0).DataValue)
+                Assert.Equal(CInt(Math.Round((depth + 40 + 20) / 3, MidpointRounding.AwayFromZero)), .AverageValue)
+                Assert.False(.SaveFlg)
+            End With
+            Assert.Equal("D51", child.dgvMark.Item(2, 0).Value)
+        Finally
+            answer.Dispose()
+            CloseAll()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub DeletingAnEndReadingRemovesItAndRecomputesTheFigures()
         Dim n = Receive(Transfer(ScannerRecord(1, 1, 30, 50, 40, 20)))
         Dim child As mdiChild = ShowRecords(n)

@@ -33,4 +33,21 @@ Public Class PrintTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub AWindowWithNoReadingsPrintsOnePageOnly()
+        Dim diameter = ShowRecords(Receive(Transfer(ScannerRecord(2, 2))))
+        Try
+            ' No readings give a page count, and so an end page, of 0.
+            SetPrivate(diameter, "iPage", 1)
+            SetPrivate(diameter, "iEndPage", 0)
+            Using page As New Bitmap(1100, 800), g = Graphics.FromImage(page)
+                Dim e As New PrintPageEventArgs(g, New Rectangle(50, 50, 1000, 700), New Rectangle(0, 0, 1100, 800), Nothing)
+                CallPrivate(diameter, "pd_PrintPage", Nothing, e)
+                Assert.False(e.HasMorePages)
+            End Using
+        Finally
+            CloseAll()
+        End Try
+    End Sub
+
 End Class
