@@ -675,7 +675,7 @@ Public Class mdiChild
         'フォーム表示（モーダル）
         sel.ShowDialog()
         ' An upper bound of 0 is taken to mean nothing was chosen.
-        If UBound(gJegSelectData) = 0 Then
+        If UBound(gJpegSelectData) = 0 Then
             Exit Sub
         End If
 
@@ -732,10 +732,10 @@ Public Class mdiChild
                                     MsgBox("有効な測定データは1個以上必要です。", MsgBoxStyle.Exclamation, "有効測定データ数確認")
                                     Exit Sub
                                 End If
-                                ' DeleateData lowers DataActiveCnt unconditionally. That count
+                                ' DeleteData lowers DataActiveCnt unconditionally. That count
                                 ' stays right because this branch is only reached for an active
                                 ' reading.
-                                DeleateData(kk)
+                                DeleteData(kk)
                             Else
                                 If .Data(kk).DataActiveFlg = 1 Then
                                     intRet = MsgBox("測定データ " & kk + 1 & " を無効化します。" & vbCrLf & "よろしいですか？", MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2 Or MsgBoxStyle.Question, "無効化確認")
@@ -774,14 +774,14 @@ Public Class mdiChild
     End Sub
 
     '----------------------------------------------------------------------------------------------
-    '   名称:       DeleateData
+    '   名称:       DeleteData
     '   機能:       対象履歴データ削除
     '   備考:
     '   
     '   作成日:     2009/09/18
     '----------------------------------------------------------------------------------------------
     '
-    Private Sub DeleateData(ByVal pDataNo As Integer)
+    Private Sub DeleteData(ByVal pDataNo As Integer)
         Dim AverageValue As Integer         '平均かぶり値
         Dim cnt As Integer
         Dim ii As Integer
@@ -907,7 +907,7 @@ Public Class mdiChild
                 '代入(除算は小数点第1位で四捨五入)
                 .MaxValue = MaxValue
                 .MinValue = MinValue
-                ' The same max, min, mean and deviation code appears in DeleateData and
+                ' The same max, min, mean and deviation code appears in DeleteData and
                 ' dgvMark_Click. Keep all three identical, or the figures will differ depending on
                 ' which action changed the data.
                 .AverageValue = CInt(Math.Round(AverageValue / .DataActiveCnt, MidpointRounding.AwayFromZero))

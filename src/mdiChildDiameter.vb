@@ -32,7 +32,7 @@ Public Class mdiChildDiameter
     ''' </summary>
     Private fMeasurementDataCnt As Integer
     ''' <summary>
-    ''' g_ReceptionDataのカウント
+    ''' gReceptionDataのカウント
     ''' </summary>
     ''' <value>数値</value>
     ''' <returns>数値</returns>
@@ -50,7 +50,7 @@ Public Class mdiChildDiameter
 
 #Region "初期処理"
 
-#Region "mdiChildWave_Load"
+#Region "mdiChildDiameter_Load"
 
     ''' <summary>
     ''' mdiChildDiameterフォームのロード処理
@@ -88,7 +88,7 @@ Public Class mdiChildDiameter
 
 #Region "画面が変わった時の処理"
 
-#Region "mdiChildWave_Resize"
+#Region "mdiChildDiameter_Resize"
 
     ''' <summary>
     ''' mdiChildDiameterフォームのリサイズ処理
@@ -107,7 +107,7 @@ Public Class mdiChildDiameter
 
 #Region "形状処理"
 
-#Region "mdiChildWave_FormClosing"
+#Region "mdiChildDiameter_FormClosing"
 
     ''' <summary>
     ''' mdiChildDiameterフォームのクローズ時処理
@@ -634,8 +634,8 @@ Public Class mdiChildDiameter
         FindForm.ShowDialog()
 
         'キャンセルや、保存するファイルが選択されなければ処理終了
-        If UBound(gJegSelectData) = 0 Then
-            ' An upper bound of 0 in gJegSelectData is treated as cancelled or nothing selected.
+        If UBound(gJpegSelectData) = 0 Then
+            ' An upper bound of 0 in gJpegSelectData is treated as cancelled or nothing selected.
             Exit Sub
         End If
 

@@ -167,7 +167,7 @@ Public Class mdiMain
     End Function
 
     ''' <summary>
-    ''' Asks once for a folder and saves JPEG (and CSV) there for each record in gJegSelectData,
+    ''' Asks once for a folder and saves JPEG (and CSV) there for each record in gJpegSelectData,
     ''' whose last slot is unused.
     ''' </summary>
     Public Function AllJpegSave() As Boolean
@@ -176,8 +176,8 @@ Public Class mdiMain
         If Folder = "" Then
             Return False
         End If
-        For i = 0 To UBound(gJegSelectData) - 1
-            If fJpegSaveAs(gJegSelectData(i), IO.Path.Combine(Folder, fDefaultFileName(gJegSelectData(i)) & ".jpg")) = False Then
+        For i = 0 To UBound(gJpegSelectData) - 1
+            If fJpegSaveAs(gJpegSelectData(i), IO.Path.Combine(Folder, fDefaultFileName(gJpegSelectData(i)) & ".jpg")) = False Then
                 Return False
             End If
         Next

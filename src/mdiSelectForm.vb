@@ -1,9 +1,9 @@
 ''' <summary>
 ''' Lists the open MDI children with checkboxes and passes the pMeasurementDataCnt of each checked
-''' one on through gJegSelectData.
+''' one on through gJpegSelectData.
 ''' </summary>
 Public Class mdiSelectForm
-    Private fJegSelectData() As Integer
+    Private fJpegSelectData() As Integer
     Private fDataDiscernment As String
 
 
@@ -16,14 +16,14 @@ Public Class mdiSelectForm
         End Set
     End Property
 
-    Private Sub getChileFormText()
+    Private Sub getChildFormText()
 
         Dim frm As Form
         Dim iIndex As Long = 0
 
-        ' fJegSelectData runs parallel to the list items by index and is always one slot longer
+        ' fJpegSelectData runs parallel to the list items by index and is always one slot longer
         ' than the item count.
-        ReDim fJegSelectData(0)
+        ReDim fJpegSelectData(0)
         For Each frm In mdiMain.MdiChildren
 
             If frm IsNot Nothing Then
@@ -32,13 +32,13 @@ Public Class mdiSelectForm
                 ' position.
                 clbSelectData.SetItemChecked(iIndex, True)
 
-                ReDim Preserve fJegSelectData(iIndex + 1)
+                ReDim Preserve fJpegSelectData(iIndex + 1)
                 ' Only a child whose Name is mdiChildDiameter is cast to that type. Every other
                 ' child is cast to mdiChild.
                 If frm.Name.CompareTo("mdiChildDiameter") = 0 Then
-                    fJegSelectData(iIndex) = CType(frm, mdiChildDiameter).pMeasurementDataCnt
+                    fJpegSelectData(iIndex) = CType(frm, mdiChildDiameter).pMeasurementDataCnt
                 Else
-                    fJegSelectData(iIndex) = CType(frm, mdiChild).pMeasurementDataCnt
+                    fJpegSelectData(iIndex) = CType(frm, mdiChild).pMeasurementDataCnt
                 End If
                 iIndex += 1
 
@@ -48,11 +48,11 @@ Public Class mdiSelectForm
     End Sub
 
     Private Sub mdiSelectForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        getChileFormText()
+        getChildFormText()
     End Sub
 
     Private Sub btキャンセル_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btキャンセル.Click
-        ReDim gJegSelectData(0)
+        ReDim gJpegSelectData(0)
         Me.Close()
     End Sub
 
@@ -62,12 +62,12 @@ Public Class mdiSelectForm
 
         ' After OK the array holds the checked counts plus one trailing slot of 0. With nothing
         ' checked it matches the single 0 left by cancel.
-        ReDim gJegSelectData(0)
+        ReDim gJpegSelectData(0)
         Try
             For i = 0 To clbSelectData.Items.Count - 1
                 If clbSelectData.GetItemChecked(i) = True Then
-                    ReDim Preserve gJegSelectData(iIndex + 1)
-                    gJegSelectData(iIndex) = fJegSelectData(i)
+                    ReDim Preserve gJpegSelectData(iIndex + 1)
+                    gJpegSelectData(iIndex) = fJpegSelectData(i)
                     iIndex += 1
                 End If
             Next

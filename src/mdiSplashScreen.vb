@@ -4,7 +4,7 @@ Public Class mdiSplashScreen
         Me.Close()
     End Sub
 
-    Private Sub frmSplashScreen_Load( _
+    Private Sub mdiSplashScreen_Load( _
        ByVal sender As System.Object, ByVal e As System.EventArgs) _
        Handles MyBase.Load
 

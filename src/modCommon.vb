@@ -326,7 +326,7 @@ Module modCommon
 	Public gMeasurementDataCnt As integer										'計測データ数
 	Public gMeasurementDataStartNo As integer									'計測データ開始No
 	Public gJpegSaveSetting As sJpegSaveSetting									'JPEG設定構造体変数
-	Public gJegSelectData() As Integer											'選択データ一時保存先
+	Public gJpegSelectData() As Integer											'選択データ一時保存先
 	Public ec As New SerialComm													'シリアルポート
 
 	Structure sMeasurementInformation										'測定情報構造体

@@ -92,7 +92,7 @@ Public Class CoverWindowTests
         Dim child As mdiChild = ShowRecords(n)
         Try
             CallPrivate(child, "DataActiveProc", 2)
-            CallPrivate(child, "DeleateData", 0)
+            CallPrivate(child, "DeleteData", 0)
             With gReceptionData(n)
                 Assert.Equal(3, .DataCnt)
                 Assert.Equal(2, .DataActiveCnt)
