@@ -66,14 +66,14 @@ Public Class mdiMarkEdit
             ' Setting SelectedIndex fires cbDiameter_SelectedIndexChanged while cbMode still holds
             ' its designer text. The depth calculation below must therefore come after this line
             ' and the mode line to overwrite that result.
-            .cbDiameter.SelectedIndex = DiameterSelectIndexs(fDiameter)    '径の設定
+            .cbDiameter.SelectedIndex = DiametertoIndex(fDiameter)    '径の設定
             .cbMode.Text = fIndextoMode(fMode)
 
         End With
 
         '深さ算出
         lDepth = DepthCal(fMode, _
-                             (fsExpectationReinforcedConcreteDiameter(fDiameter)), _
+                             fsExpectationReinforcedConcreteDiameter(fDiameter), _
                               fData1, _
                               fData2, _
                               fExtensionMode)
@@ -84,7 +84,7 @@ Public Class mdiMarkEdit
     Private Sub cbDiameter_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbDiameter.SelectedIndexChanged
         Dim lDepth As Long
         lDepth = DepthCal(fModetoIndex(cbMode.Text), _
-                              (fsExpectationReinforcedConcreteDiameter(DiameterSelectedIndexs(cbDiameter.SelectedIndex))), _
+                              fsExpectationReinforcedConcreteDiameter(IndextoDiameter(cbDiameter.SelectedIndex)), _
                                fData1, _
                                fData2, _
                                fExtensionMode)
@@ -99,7 +99,7 @@ Public Class mdiMarkEdit
 
     Private Sub btOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btOK.Click
         With Me
-            .pDiameter = DiameterSelectedIndexs(.cbDiameter.SelectedIndex)    '径の設定
+            .pDiameter = IndextoDiameter(.cbDiameter.SelectedIndex)    '径の設定
         End With
         ' The dialog result hides the form rather than closing it, so the caller can still read
         ' pDiameter; after a plain Hide, Mono leaves the other windows disabled.
@@ -110,7 +110,7 @@ Public Class mdiMarkEdit
     ''' Maps a combo index to a diameter code. Code 1 has no entry, so index 1 (D10) gives code 2
     ''' and index 12 (D51) gives 13. The cases must follow the order of the cbDiameter items.
     ''' </summary>
-    Private Function DiameterSelectedIndexs(ByVal pIndex As Integer) As Integer
+    Private Function IndextoDiameter(ByVal pIndex As Integer) As Integer
         Dim iRtn As Integer
 
         Select Case pIndex
@@ -141,17 +141,17 @@ Public Class mdiMarkEdit
             Case 12
                 iRtn = 13
         End Select
-        DiameterSelectedIndexs = iRtn
+        IndextoDiameter = iRtn
     End Function
 
 
     ''' <summary>
-    ''' Inverse of DiameterSelectedIndexs. Code 1 and any code outside 0 to 13 leave iRtn at 0,
+    ''' Inverse of IndextoDiameter. Code 1 and any code outside 0 to 13 leave iRtn at 0,
     ''' which selects D06.
     ''' </summary>
-    Private Function DiameterSelectIndexs(ByVal pIndex As Integer) As Integer
+    Private Function DiametertoIndex(ByVal pDiameter As Integer) As Integer
         Dim iRtn As Integer
-        Select Case pIndex
+        Select Case pDiameter
             Case 0
                 iRtn = 0
             Case 2
@@ -179,7 +179,7 @@ Public Class mdiMarkEdit
             Case 13
                 iRtn = 12
         End Select
-        DiameterSelectIndexs = iRtn
+        DiametertoIndex = iRtn
     End Function
 
 End Class
