@@ -120,19 +120,19 @@ Public Class mdiChildDiameter
         ' The default button is the third one, Cancel. Answering No closes without saving. A save
         ' that returns False keeps the window open.
         If gReceptionData(fMeasurementDataCnt).SaveFlg = False Then
-            Dim Head As MsgBoxResult
+            Dim Answer As MsgBoxResult
             Dim Result As Boolean
-            Head = MsgBox("閉じようとしている測定データはまだファイル保存されていません。" & vbCrLf & _
+            Answer = MsgBox("閉じようとしている測定データはまだファイル保存されていません。" & vbCrLf & _
                           "保存してから閉じますか？", _
                           vbQuestion + vbYesNoCancel + vbDefaultButton3, Nothing)
             '取り消しなら終了せず戻る
-            If Head = MsgBoxResult.Cancel Then
+            If Answer = MsgBoxResult.Cancel Then
                 e.Cancel = True
                 Exit Sub
             End If
 
             '保存してから閉じますかの場合
-            If Head = MsgBoxResult.Yes Then
+            If Answer = MsgBoxResult.Yes Then
                 'tdlファイル保存
                 Result = mdiMain.TDLfileSave(fMeasurementDataCnt)
                 If Result = True Then
@@ -275,22 +275,22 @@ Public Class mdiChildDiameter
     ByVal e As System.EventArgs) Handles tmEditMenuファイル番号.Click
 
         Dim Result As Boolean
-        Dim LinkValue As String
+        Dim InputValue As String
         Dim ResultValue As String
 
-        LinkValue = InputBox("ファイル番号を0～999の半角数字で" & vbCrLf & _
+        InputValue = InputBox("ファイル番号を0～999の半角数字で" & vbCrLf & _
         "入力してください。", "ファイル番号入力")
 
         '入力しない場合、終了
-        If Trim(LinkValue) = "" Then
+        If Trim(InputValue) = "" Then
             Exit Sub
         End If
 
-        If IsNumeric(LinkValue) Then
+        If IsNumeric(InputValue) Then
             ' IsNumeric accepts decimals, and CInt rounds them, so 1.5 is stored as 002.
-            If 0 <= Math.Round(CDbl(LinkValue)) And Math.Round(CDbl(LinkValue)) <= 999 Then
+            If 0 <= Math.Round(CDbl(InputValue)) And Math.Round(CDbl(InputValue)) <= 999 Then
                 ' Zero-padded to three digits, so 7 is stored as 007.
-                ResultValue = Format(CInt(LinkValue), "000")
+                ResultValue = Format(CInt(InputValue), "000")
                 gReceptionData(fMeasurementDataCnt).DataNo = ResultValue
             Else
                 MsgBox("ファイル番号は0～999の間で入力してください。", _
@@ -330,18 +330,18 @@ Public Class mdiChildDiameter
     ByVal e As System.EventArgs) Handles tmEditMenu測定者.Click
 
         Dim Result As Boolean
-        Dim LinkValue As String
+        Dim InputValue As String
 
-        LinkValue = InputBox("測定者名を10文字以内で入力してください。", "測定者名入力")
+        InputValue = InputBox("測定者名を10文字以内で入力してください。", "測定者名入力")
 
         '入力しない場合、終了
-        If Trim(LinkValue) = "" Then
+        If Trim(InputValue) = "" Then
             Exit Sub
         End If
 
         ' Input longer than 10 characters is cut to the first 10. Blank input is rejected by the
         ' Trim check, but the stored value is not trimmed.
-        gReceptionData(fMeasurementDataCnt).Measurer = Mid(LinkValue, 1, 10)
+        gReceptionData(fMeasurementDataCnt).Measurer = Mid(InputValue, 1, 10)
 
         '入力変更反映処理
         Result = DrawPicture()
@@ -367,16 +367,16 @@ Public Class mdiChildDiameter
     ByVal e As System.EventArgs) Handles tmEditMenu測定場所.Click
 
         Dim Result As Boolean
-        Dim LinkValue As String
+        Dim InputValue As String
 
-        LinkValue = InputBox("測定場所名を10文字以内で入力してください。", "測定場所名入力")
+        InputValue = InputBox("測定場所名を10文字以内で入力してください。", "測定場所名入力")
 
         '入力しない場合、終了
-        If Trim(LinkValue) = "" Then
+        If Trim(InputValue) = "" Then
             Exit Sub
         End If
 
-        gReceptionData(fMeasurementDataCnt).MeasurementPlace = Mid(LinkValue, 1, 10)
+        gReceptionData(fMeasurementDataCnt).MeasurementPlace = Mid(InputValue, 1, 10)
 
         '入力変更反映処理
         Result = DrawPicture()
@@ -401,18 +401,18 @@ Public Class mdiChildDiameter
     Private Sub tmEditMenu測定日付_Click(ByVal sender As System.Object, _
     ByVal e As System.EventArgs) Handles tmEditMenu測定日付.Click
 
-        Dim LinkValue As String
+        Dim InputValue As String
         Dim Result As Boolean
 
-        LinkValue = InputBox("測定日付をyyyy/mm/ddで入力してください。" & vbCrLf & _
+        InputValue = InputBox("測定日付をyyyy/mm/ddで入力してください。" & vbCrLf & _
         "【例】2009年1月2日　→　2009/01/02", "測定日付入力")
 
         '入力しない場合、終了
-        If Trim(LinkValue) = "" Then
+        If Trim(InputValue) = "" Then
             Exit Sub
         End If
 
-        If IsDate(LinkValue) = False Then
+        If IsDate(InputValue) = False Then
             MsgBox("入力された値は日付ではありません。" & vbCrLf & _
                     "yyyy/mm/ddで入力してください。" & vbCrLf & _
                     "【例】2009年1月2日　→　2009/01/02", _
@@ -420,7 +420,7 @@ Public Class mdiChildDiameter
             Exit Sub
         Else
             ' Any form IsDate accepts is stored normalised as yyyy/MM/dd.
-            gReceptionData(fMeasurementDataCnt).MeasurementDate = Format(CDate(LinkValue), "yyyy/MM/dd")
+            gReceptionData(fMeasurementDataCnt).MeasurementDate = Format(CDate(InputValue), "yyyy/MM/dd")
         End If
 
         '入力変更反映処理
@@ -446,18 +446,18 @@ Public Class mdiChildDiameter
     Private Sub tmEditMenu測定時刻_Click(ByVal sender As System.Object, _
     ByVal e As System.EventArgs) Handles tmEditMenu測定時刻.Click
 
-        Dim LinkValue As String
+        Dim InputValue As String
         Dim Result As Boolean
 
-        LinkValue = InputBox("測定時刻をhh:mm:ssで入力してください。" & vbCrLf & _
+        InputValue = InputBox("測定時刻をhh:mm:ssで入力してください。" & vbCrLf & _
         "【例】1時2分3秒　→　01:02:03", "測定時刻入力")
 
         '入力しない場合、終了
-        If Trim(LinkValue) = "" Then
+        If Trim(InputValue) = "" Then
             Exit Sub
         End If
 
-        If IsDate(LinkValue) = False Then
+        If IsDate(InputValue) = False Then
             MsgBox("入力された値は時刻ではありません。" & vbCrLf & _
                     "hh:mm:ssで入力してください。" & vbCrLf & _
                     "【例】1時2分3秒　→　01:02:03", _
@@ -466,7 +466,7 @@ Public Class mdiChildDiameter
         Else
             ' Stored as 24-hour HH:mm:ss. A date-only entry passes IsDate and is stored as
             ' 00:00:00.
-            gReceptionData(fMeasurementDataCnt).MeasurementTime = Format(CDate(LinkValue), "HH:mm:ss")
+            gReceptionData(fMeasurementDataCnt).MeasurementTime = Format(CDate(InputValue), "HH:mm:ss")
         End If
 
         '入力変更反映処理
@@ -492,25 +492,25 @@ Public Class mdiChildDiameter
     Private Sub tmEditMenu作成日付_Click(ByVal sender As System.Object, _
     ByVal e As System.EventArgs) Handles tmEditMenu作成日付.Click
 
-        Dim LinkValue As String
+        Dim InputValue As String
         Dim Result As Boolean
 
-        LinkValue = InputBox("作成日付をyyyy/mm/ddで入力してください。" & vbCrLf & _
+        InputValue = InputBox("作成日付をyyyy/mm/ddで入力してください。" & vbCrLf & _
         "【例】2009年1月2日　→　2009/01/02", "測定日付入力")
 
         '入力しない場合、終了
-        If Trim(LinkValue) = "" Then
+        If Trim(InputValue) = "" Then
             Exit Sub
         End If
 
-        If IsDate(LinkValue) = False Then
+        If IsDate(InputValue) = False Then
             MsgBox("入力された値は日付ではありません。" & vbCrLf & _
                     "yyyy/mm/ddで入力してください。" & vbCrLf & _
                     "【例】2009年1月2日　→　2009/01/02", _
             vbExclamation, "日付入力不正")
             Exit Sub
         Else
-            gReceptionData(fMeasurementDataCnt).MakeDate = Format(CDate(LinkValue), "yyyy/MM/dd")
+            gReceptionData(fMeasurementDataCnt).MakeDate = Format(CDate(InputValue), "yyyy/MM/dd")
         End If
 
         '入力変更反映処理
@@ -628,10 +628,10 @@ Public Class mdiChildDiameter
     ByVal e As System.EventArgs) Handles tmJpegMenuすべてをJPEG保存.Click
 
         Dim Result As Boolean
-        Dim FindForm As New mdiSelectForm
+        Dim SelectForm As New mdiSelectForm
 
-        FindForm.pDataDiscernment = "FF02"
-        FindForm.ShowDialog()
+        SelectForm.pDataDiscernment = "FF02"
+        SelectForm.ShowDialog()
 
         'キャンセルや、保存するファイルが選択されなければ処理終了
         If UBound(gJpegSelectData) = 0 Then
