@@ -290,17 +290,17 @@ Public Class mdiChild
                     ' drawn as a red outline.
                     If .Data(ii).DataValue < .SettingAllowancePuttingOnThickness Then
                         If .Data(ii).DataActiveFlg = 1 Then
-                            g.FillEllipse(Brushes.Red, jGraphX + 15 * ii, jGraphY + iGraphRate * .Data(ii + 0).DataValue, 15, 15)     '赤丸（中塗りつぶし）
+                            g.FillEllipse(Brushes.Red, jGraphX + 15 * ii, jGraphY + iGraphRate * .Data(ii).DataValue, 15, 15)     '赤丸（中塗りつぶし）
                         Else
-                            g.FillEllipse(Brushes.White, jGraphX + 15 * ii, jGraphY + iGraphRate * .Data(ii + 0).DataValue, 15, 15)   '白丸（中塗りつぶし）
-                            g.DrawEllipse(Pens.Red, jGraphX + 15 * ii, jGraphY + iGraphRate * .Data(ii + 0).DataValue, 15, 15)        '赤丸（枠線）
+                            g.FillEllipse(Brushes.White, jGraphX + 15 * ii, jGraphY + iGraphRate * .Data(ii).DataValue, 15, 15)   '白丸（中塗りつぶし）
+                            g.DrawEllipse(Pens.Red, jGraphX + 15 * ii, jGraphY + iGraphRate * .Data(ii).DataValue, 15, 15)        '赤丸（枠線）
                         End If
                     Else
                         If .Data(ii).DataActiveFlg = 1 Then
-                            g.FillEllipse(Brushes.Black, jGraphX + 15 * ii, jGraphY + iGraphRate * .Data(ii + 0).DataValue, 15, 15)    '黒丸（中塗りつぶし）
+                            g.FillEllipse(Brushes.Black, jGraphX + 15 * ii, jGraphY + iGraphRate * .Data(ii).DataValue, 15, 15)    '黒丸（中塗りつぶし）
                         Else
-                            g.FillEllipse(Brushes.White, jGraphX + 15 * ii, jGraphY + iGraphRate * .Data(ii + 0).DataValue, 15, 15)   '白丸（中塗りつぶし）
-                            g.DrawEllipse(Pens.Black, jGraphX + 15 * ii, jGraphY + iGraphRate * .Data(ii + 0).DataValue, 15, 15)        '黒丸（枠線）
+                            g.FillEllipse(Brushes.White, jGraphX + 15 * ii, jGraphY + iGraphRate * .Data(ii).DataValue, 15, 15)   '白丸（中塗りつぶし）
+                            g.DrawEllipse(Pens.Black, jGraphX + 15 * ii, jGraphY + iGraphRate * .Data(ii).DataValue, 15, 15)        '黒丸（枠線）
                         End If
                     End If
                     ' Reading numbers above each column are 1-based.
@@ -938,7 +938,6 @@ Public Class mdiChild
     Private Sub tmFileMenu印刷_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmFileMenu印刷.Click
         Dim pd As Printing.PrintDocument    'プリンタードキュメント
         Dim pdiag As PrintDialog            '印刷ダイアログ
-        Dim ppk As Printing.PaperKind       '用紙の種類
 
         Try
             ' Page count is the ceiling of DataCnt / 25, built without a Ceiling call: Int rounds
@@ -958,8 +957,6 @@ Public Class mdiChild
             pd = New Printing.PrintDocument()
             'PrintPageイベントハンドラを追加
             AddHandler pd.PrintPage, AddressOf pd_PrintPage
-
-            ppk = Printing.PaperKind.A4
 
             '横向き印刷をするときは、次のようにする
             pd.DefaultPageSettings.Landscape = True

@@ -1,8 +1,4 @@
-Imports System.Drawing.Drawing2D
-Imports System.Drawing.Imaging
 Imports System.Drawing.Printing
-Imports System.Object
-Imports Microsoft.Win32
 
 ''' <summary>
 ''' Child window for one gReceptionData entry, chosen by pMeasurementDataCnt.
@@ -191,7 +187,7 @@ Public Class mdiChildDiameter
                 If Dr_X + 50 * .DataCnt + 10 > pbJpeg.ClientRectangle.Width Then
                     pbJpeg.Width = Dr_X + 50 * .DataCnt + 10
                     ' Height comes from pbJpeg's client height, 150 px in the designer.
-                    pbJpeg.Image = New Bitmap(CInt(Dr_X + 50 * .DataCnt + 10), pbJpeg.ClientRectangle.Height)
+                    pbJpeg.Image = New Bitmap(Dr_X + 50 * .DataCnt + 10, pbJpeg.ClientRectangle.Height)
                 Else
                     pbJpeg.Image = New Bitmap(pbJpeg.ClientRectangle.Width, pbJpeg.ClientRectangle.Height)
                 End If
@@ -276,7 +272,6 @@ Public Class mdiChildDiameter
 
         Dim Result As Boolean
         Dim InputValue As String
-        Dim ResultValue As String
 
         InputValue = InputBox("ファイル番号を0～999の半角数字で" & vbCrLf & _
         "入力してください。", "ファイル番号入力")
@@ -290,8 +285,7 @@ Public Class mdiChildDiameter
             ' IsNumeric accepts decimals, and CInt rounds them, so 1.5 is stored as 002.
             If 0 <= Math.Round(CDbl(InputValue)) And Math.Round(CDbl(InputValue)) <= 999 Then
                 ' Zero-padded to three digits, so 7 is stored as 007.
-                ResultValue = Format(CInt(InputValue), "000")
-                gReceptionData(fMeasurementDataCnt).DataNo = ResultValue
+                gReceptionData(fMeasurementDataCnt).DataNo = Format(CInt(InputValue), "000")
             Else
                 MsgBox("ファイル番号は0～999の間で入力してください。", _
                 vbExclamation, "数字入力不正")
@@ -679,8 +673,6 @@ Public Class mdiChildDiameter
 
             Dim pd As New PrintDocument
             AddHandler pd.PrintPage, AddressOf pd_PrintPage
-            ''用紙サイズの設定
-            Dim p_kind As Printing.PaperKind = PaperKind.A4
             '横向きに印刷
             pd.DefaultPageSettings.Landscape = True
             pd.DocumentName = Me.Text
@@ -728,7 +720,7 @@ Public Class mdiChildDiameter
             pbPrint.Image = Nothing
             ' pbPrint is never shown (Visible = False). It only supplies the 480 x 406 canvas size
             ' for each printed page.
-            pbPrint.Image = New Bitmap(CInt(pbPrint.ClientRectangle.Width), CInt(pbPrint.ClientRectangle.Height))
+            pbPrint.Image = New Bitmap(pbPrint.ClientRectangle.Width, pbPrint.ClientRectangle.Height)
             g = Graphics.FromImage(pbPrint.Image)
 
             Dim Image As Drawing.Image = pbPrint.Image

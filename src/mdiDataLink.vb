@@ -33,9 +33,6 @@ Public Class mdiDataLink
             Dim Str検索文字列 As String    ' ex) "Silicon Labs CP210"
 
             strUseComNo = GetUseComNo()
-            Dim strLen As Integer
-
-            strLen = Len(strUseComNo)
             Str検索文字列 = "Silicon Labs CP210" ' EU-10pで使用しているポートの検索文字列
 
             Dim Pos As Integer
@@ -76,9 +73,6 @@ Public Class mdiDataLink
         Dim RtnString As String
 
         strUseComNo = GetUseComNo()
-        Dim strLen As Integer
-
-        strLen = Len(strUseComNo)
         Str検索文字列 = "Silicon Labs CP210" ' EU-10pで使用しているポートの検索文字列
 
         Dim Pos As Integer
@@ -349,7 +343,7 @@ Public Class mdiDataLink
                         .Data(i).DataActiveFlg = 1
                         .Data(i).ADData1 = "&H" & Hex(fReceptionData(j + 1)) & clsString.Right("0" & Hex(fReceptionData(j + 2)), 2) & clsString.Right("0" & Hex(fReceptionData(j + 3)), 2)
                         .Data(i).ADData2 = "&H" & Hex(fReceptionData(j + 4)) & clsString.Right("0" & Hex(fReceptionData(j + 5)), 2) & clsString.Right("0" & Hex(fReceptionData(j + 6)), 2)
-                        .Data(i).DataValue = ("&H" & Hex(fReceptionData(j + 7)))
+                        .Data(i).DataValue = fReceptionData(j + 7)
 
                         ' -1 marks "no value yet", so the first entry always sets both limits;
                         ' byte values are never negative.
@@ -357,9 +351,9 @@ Public Class mdiDataLink
                         If MinValue = -1 Or MinValue > .Data(i).DataValue Then MinValue = .Data(i).DataValue
                         Total = Total + .Data(i).DataValue
 
-                        .Data(i).Mode = ("&H" & Hex(fReceptionData(j + 8)))
-                        .Data(i).Diameter = ("&H" & Hex(fReceptionData(j + 9)))
-                        .Data(i).ExtensionMode = ("&H" & Hex(fReceptionData(j + 10)))
+                        .Data(i).Mode = fReceptionData(j + 8)
+                        .Data(i).Diameter = fReceptionData(j + 9)
+                        .Data(i).ExtensionMode = fReceptionData(j + 10)
                         ' Each entry takes 17 bytes, of which offsets 1 to 10 are read.
                         j = j + 7 + 10
                     Next i
@@ -454,7 +448,7 @@ Public Class mdiDataLink
 
                     j = j + 15
                     For i = 0 To .DataCnt - 1
-                        .DiameterData(i).Diameter = ("&H" & Hex(fReceptionData(j + 1)))
+                        .DiameterData(i).Diameter = fReceptionData(j + 1)
 
                         ' Each diameter entry takes 12 bytes, of which only offset 1 is read.
                         j = j + 8 + 4
@@ -529,10 +523,6 @@ Public Class mdiDataLink
         Obj = GetObject("winmgmts:\\" & "." & "\root\cimv2")
         ' Only devices whose Name contains "(COM" and ends with ")" are returned.
         Col = Obj.ExecQuery("Select * from Win32_PNPEntity Where (ClassGuid = '{4D36E978-E325-11CE-BFC1-08002BE10318}') and (Name like '%(COM%)')")
-
-        ' デバイスが見つかれば件数は１以上
-        Dim iCnt As Integer
-        iCnt = Col.Count
 
         Dim Item As Object
         Dim strRtn As String
