@@ -60,7 +60,7 @@ Public Class mdiDataLink
 
     Private Sub mdiDataLink_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ec.COMnClose = 0
-        IniFileWrite("COMPortSetting", "COMPort", Mid(lbCOM.Text, 4), Application.StartupPath & "\鉄測DataLinker.ini")
+        IniFileWrite(INI_FILE_DAIKOUMOKU_COM, "COMPort", Mid(lbCOM.Text, 4), Application.StartupPath & "\" & INI_FILE)
     End Sub
 
     ''' <summary>

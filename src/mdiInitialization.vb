@@ -52,18 +52,18 @@ Public Class mdiInitialization
             ' Uses the same blank checks as above, so the file only receives values already
             ' applied in memory.
             If Trim(txt測定者名.Text) <> "" Then
-                Call IniFileWrite("Common", "Measurer", Mid(gMeasurementInformation.Measurer, 1, 10), System.Windows.Forms.Application.StartupPath & "\鉄測DataLinker.ini")
+                Call IniFileWrite(INI_FILE_DAIKOUMOKU_COMMON, "Measurer", Mid(gMeasurementInformation.Measurer, 1, 10), System.Windows.Forms.Application.StartupPath & "\" & INI_FILE)
             End If
             If Trim(txt測定場所名.Text) <> "" Then
-                Call IniFileWrite("Common", "MeasurementPlace", Mid(gMeasurementInformation.MeasurementPlace, 1, 10), System.Windows.Forms.Application.StartupPath & "\鉄測DataLinker.ini")
+                Call IniFileWrite(INI_FILE_DAIKOUMOKU_COMMON, "MeasurementPlace", Mid(gMeasurementInformation.MeasurementPlace, 1, 10), System.Windows.Forms.Application.StartupPath & "\" & INI_FILE)
             End If
             If Trim(txt許容かぶり厚.Text) <> "" Then
                 If IsNumeric(txt許容かぶり厚.Text) = True Then
-                    Call IniFileWrite("Common", "SettingAllowancePuttingOnThickness", CStr(gMeasurementInformation.SettingAllowancePuttingOnThickness), System.Windows.Forms.Application.StartupPath & "\鉄測DataLinker.ini")
+                    Call IniFileWrite(INI_FILE_DAIKOUMOKU_COMMON, "SettingAllowancePuttingOnThickness", CStr(gMeasurementInformation.SettingAllowancePuttingOnThickness), System.Windows.Forms.Application.StartupPath & "\" & INI_FILE)
                 End If
             End If
 
-            Call IniFileWrite("Common", "CSVSaveOnOffFlg", CStr(gJpegSaveSetting.CSVSaveOnOffFlg), System.Windows.Forms.Application.StartupPath & "\鉄測DataLinker.ini")
+            Call IniFileWrite(INI_FILE_DAIKOUMOKU_COMMON, "CSVSaveOnOffFlg", CStr(gJpegSaveSetting.CSVSaveOnOffFlg), System.Windows.Forms.Application.StartupPath & "\" & INI_FILE)
 
             MsgBox("正常に設定されました。", vbInformation + vbOKOnly)
         Catch ex As Exception
